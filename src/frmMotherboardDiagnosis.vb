@@ -29,14 +29,19 @@ Public Class frmMotherboardDiagnosis
             For i As Integer = 1 To CInt(_iRootCount)
                 Dim _oName As Object
                 _oName = tcClient.ReadAny(_iRootIndices(i) + &H5000, 7, _iRootIndices(i).GetType)
-                ' The first match wins. With no match, _iIndexGroup stays 0 and the timer
-                ' still polls it.
+                ' The first match wins. With no match, _iIndexGroup stays 0.
                 If _oName = 32 Then
                     ' Root index 3 gives index group &H9003.
                     _iIndexGroup = &H9000 + _iRootIndices(i)
                     Exit For
                 End If
             Next
+
+            ' Leaving here keeps the timer off, so index group 0 is never polled.
+            If _iIndexGroup = 0 Then
+                lblCurrent.Text = "No motherboard temperature module found."
+                Exit Sub
+            End If
 
             tmrTimer1.Enabled = True
         Catch ex As Exception
