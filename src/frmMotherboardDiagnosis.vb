@@ -20,8 +20,8 @@ Public Class frmMotherboardDiagnosis
             End If
 
             Dim _iRootCount As UInteger
-            _iRootCount = CUInt(tcClient.ReadAny(CInt(&H5000), 2, _iRootCount.GetType))
-            Dim _iRootIndices(_iRootCount) As UShort
+            _iRootCount = CUInt(tcClient.ReadAny(&H5000, 2, _iRootCount.GetType))
+            Dim _iRootIndices As UShort()
             ' Reads count+1 entries, but the loop uses only elements 1 to count, so element 0
             ' is never an index.
             _iRootIndices = CType(tcClient.ReadAny(&H5000, 1, GetType(UShort()), New Integer() {CInt(_iRootCount + 1)}), UShort())
