@@ -27,10 +27,10 @@ Public Class frmMotherboardDiagnosis
             _iRootIndices = CType(tcClient.ReadAny(&H5000, 1, GetType(UShort()), New Integer() {CInt(_iRootCount + 1)}), UShort())
 
             For i As Integer = 1 To CInt(_iRootCount)
-                Dim _oName As Object
-                _oName = tcClient.ReadAny(_iRootIndices(i) + &H5000, 7, _iRootIndices(i).GetType)
+                Dim _oType As Object
+                _oType = tcClient.ReadAny(_iRootIndices(i) + &H5000, 7, _iRootIndices(i).GetType)
                 ' The first match wins. With no match, _iIndexGroup stays 0.
-                If _oName = 32 Then
+                If _oType = 32 Then
                     ' Root index 3 gives index group &H9003.
                     _iIndexGroup = &H9000 + _iRootIndices(i)
                     Exit For
